@@ -30,8 +30,8 @@ Public Class _Default
     ''' </summary>
     Protected Sub Button1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button1.Click
         Me.ViewState("type") = 0
-        Dim cnt1 As Integer = CInt(Me.TextBox1.Text)
-        Dim cnt2 As Integer = CInt(Me.TextBox2.Text)
+        Dim cnt1 As Integer = If(IsNumeric(Me.TextBox1.Text), CInt(Me.TextBox1.Text), 0)
+        Dim cnt2 As Integer = If(IsNumeric(Me.TextBox2.Text), CInt(Me.TextBox2.Text), 0)
 
         Me.Table1.Rows.Clear()
         '行作成
@@ -52,8 +52,8 @@ Public Class _Default
     ''' </summary>
     Protected Sub Button2_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button2.Click
         Me.ViewState("type") = 1
-        Dim cnt1 As Integer = CInt(Me.TextBox1.Text)
-        Dim cnt2 As Integer = CInt(Me.TextBox2.Text)
+        Dim cnt1 As Integer = If(IsNumeric(Me.TextBox1.Text), CInt(Me.TextBox1.Text), 0)
+        Dim cnt2 As Integer = If(IsNumeric(Me.TextBox2.Text), CInt(Me.TextBox2.Text), 0)
 
         Me.Table1.Rows.Clear()
         '行作成
@@ -84,8 +84,8 @@ Public Class _Default
     ''' </summary>
     Protected Sub Button3_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button3.Click
         Me.ViewState("type") = 2
-        Dim cnt1 As Integer = CInt(Me.TextBox1.Text)
-        Dim cnt2 As Integer = CInt(Me.TextBox2.Text)
+        Dim cnt1 As Integer = If(IsNumeric(Me.TextBox1.Text), CInt(Me.TextBox1.Text), 0)
+        Dim cnt2 As Integer = If(IsNumeric(Me.TextBox2.Text), CInt(Me.TextBox2.Text), 0)
 
         Me.Table1.Rows.Clear()
         '行作成
@@ -123,8 +123,8 @@ Public Class _Default
     ''' ボタンテーブル作成
     ''' </summary>
     Private Sub ButtonMaking()
-        Dim cnt1 As Integer = CInt(Me.TextBox1.Text)
-        Dim cnt2 As Integer = CInt(Me.TextBox2.Text)
+        Dim cnt1 As Integer = If(IsNumeric(Me.TextBox1.Text), CInt(Me.TextBox1.Text), 0)
+        Dim cnt2 As Integer = If(IsNumeric(Me.TextBox2.Text), CInt(Me.TextBox2.Text), 0)
 
         Me.Table1.Rows.Clear()
         '行作成
@@ -178,8 +178,8 @@ Public Class _Default
     ''' テキストボックスとボタンテーブル作成
     ''' </summary>
     Private Sub TextBoxButtonMaking()
-        Dim cnt1 As Integer = CInt(Me.TextBox1.Text)
-        Dim cnt2 As Integer = CInt(Me.TextBox2.Text)
+        Dim cnt1 As Integer = If(IsNumeric(Me.TextBox1.Text), CInt(Me.TextBox1.Text), 0)
+        Dim cnt2 As Integer = If(IsNumeric(Me.TextBox2.Text), CInt(Me.TextBox2.Text), 0)
         Dim idx As Integer
 
         Me.Table1.Rows.Clear()

@@ -48,6 +48,7 @@ Public Class DefaultPageTests
         Assert.Contains("<td>Row 1, Cell 1</td><td>Row 1, Cell 2</td>", page)
         Assert.Contains("<td>Row 3, Cell 1</td><td>Row 3, Cell 2</td>", page)
         Assert.Equal(6, Regex.Matches(page, "<td>Row \d, Cell \d</td>").Count)
+        Assert.Matches("<table id=""Table1"">\s*</table>", PostBack(Open(), "TextBox1", "", "Button1", "デフォルト"))
     End Sub
 
     <Fact>
@@ -73,6 +74,7 @@ Public Class DefaultPageTests
         Dim clicked As String = PostBack(table, "2_1", "実行(2,1)")
         Assert.Contains("alert('このボタンの位置 (2,1)');", clicked)
         Assert.Contains("No:3_2<input type=""submit"" name=""3_2"" value=""実行(3,2)""", clicked)
+        Assert.Matches("<table id=""Table1"">\s*</table>", PostBack(table, "TextBox1", "", "Button1", "デフォルト"))
     End Sub
 
     <Fact>
