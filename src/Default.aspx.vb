@@ -62,7 +62,6 @@ Public Class _Default
             '列作成
             For j As Integer = 1 To cnt2
                 Dim cell As New TableCell
-                Dim txtKey As String = i & "_" & j
                 Dim literal As New Web.UI.LiteralControl
                 Dim hLink As New HyperLink
                 literal.Text = "Buy: "
