@@ -213,8 +213,8 @@ Public Class _Default
     Private Sub TextButton_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim b As Button = CType(sender, Button)
         Dim buttonName As String = b.ID
-        Dim text As TextBox = CType(Me.FindControl("txt" + buttonName), TextBox)
-        Me.JMsgBox("このセルのTextBoxの内容は (" + text.Text + ")です。")
+        Dim txtBox As TextBox = CType(Me.FindControl("txt" + buttonName), TextBox)
+        Me.JMsgBox("このセルのTextBoxの内容は (" + txtBox.Text + ")です。")
     End Sub
 
     ''' <summary>
