@@ -155,14 +155,14 @@ Public Class _Default
     Private Sub Button_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim b As Button = CType(sender, Button)
         Dim buttonName As String = b.ID
-        Dim serect_num_one As String
-        Dim serect_num_two As String
+        Dim rowNo As String
+        Dim colNo As String
 
         Dim x As Integer
         x = InStr(buttonName, "_")
-        serect_num_one = Left(buttonName, x - 1)
-        serect_num_two = Mid(buttonName, x + 1)
-        Me.JMsgBox("このボタンの位置 (" + serect_num_one.ToString + "," + serect_num_two.ToString + ")")
+        rowNo = Left(buttonName, x - 1)
+        colNo = Mid(buttonName, x + 1)
+        Me.JMsgBox("このボタンの位置 (" + rowNo + "," + colNo + ")")
     End Sub
 
     ''' <summary>
