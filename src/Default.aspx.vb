@@ -30,8 +30,8 @@ Public Class _Default
     ''' </summary>
     Protected Sub Button1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button1.Click
         Me.ViewState("type") = 0
-        Dim cnt1 As Integer = If(IsNumeric(Me.TextBox1.Text), CInt(Me.TextBox1.Text), 0)
-        Dim cnt2 As Integer = If(IsNumeric(Me.TextBox2.Text), CInt(Me.TextBox2.Text), 0)
+        Dim cnt1 As Integer = Me.ToCount(Me.TextBox1.Text)
+        Dim cnt2 As Integer = Me.ToCount(Me.TextBox2.Text)
 
         Me.Table1.Rows.Clear()
         '行作成
@@ -52,8 +52,8 @@ Public Class _Default
     ''' </summary>
     Protected Sub Button2_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button2.Click
         Me.ViewState("type") = 1
-        Dim cnt1 As Integer = If(IsNumeric(Me.TextBox1.Text), CInt(Me.TextBox1.Text), 0)
-        Dim cnt2 As Integer = If(IsNumeric(Me.TextBox2.Text), CInt(Me.TextBox2.Text), 0)
+        Dim cnt1 As Integer = Me.ToCount(Me.TextBox1.Text)
+        Dim cnt2 As Integer = Me.ToCount(Me.TextBox2.Text)
 
         Me.Table1.Rows.Clear()
         '行作成
@@ -83,8 +83,8 @@ Public Class _Default
     ''' </summary>
     Protected Sub Button3_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button3.Click
         Me.ViewState("type") = 2
-        Dim cnt1 As Integer = If(IsNumeric(Me.TextBox1.Text), CInt(Me.TextBox1.Text), 0)
-        Dim cnt2 As Integer = If(IsNumeric(Me.TextBox2.Text), CInt(Me.TextBox2.Text), 0)
+        Dim cnt1 As Integer = Me.ToCount(Me.TextBox1.Text)
+        Dim cnt2 As Integer = Me.ToCount(Me.TextBox2.Text)
 
         Me.Table1.Rows.Clear()
         '行作成
@@ -122,8 +122,8 @@ Public Class _Default
     ''' ボタンテーブル作成
     ''' </summary>
     Private Sub ButtonMaking()
-        Dim cnt1 As Integer = If(IsNumeric(Me.TextBox1.Text), CInt(Me.TextBox1.Text), 0)
-        Dim cnt2 As Integer = If(IsNumeric(Me.TextBox2.Text), CInt(Me.TextBox2.Text), 0)
+        Dim cnt1 As Integer = Me.ToCount(Me.TextBox1.Text)
+        Dim cnt2 As Integer = Me.ToCount(Me.TextBox2.Text)
 
         Me.Table1.Rows.Clear()
         '行作成
@@ -177,8 +177,8 @@ Public Class _Default
     ''' テキストボックスとボタンテーブル作成
     ''' </summary>
     Private Sub TextBoxButtonMaking()
-        Dim cnt1 As Integer = If(IsNumeric(Me.TextBox1.Text), CInt(Me.TextBox1.Text), 0)
-        Dim cnt2 As Integer = If(IsNumeric(Me.TextBox2.Text), CInt(Me.TextBox2.Text), 0)
+        Dim cnt1 As Integer = Me.ToCount(Me.TextBox1.Text)
+        Dim cnt2 As Integer = Me.ToCount(Me.TextBox2.Text)
         Dim idx As Integer
 
         Me.Table1.Rows.Clear()
@@ -216,6 +216,13 @@ Public Class _Default
         Dim txtBox As TextBox = CType(Me.FindControl("txt" + buttonName), TextBox)
         Me.JMsgBox("このセルのTextBoxの内容は (" + txtBox.Text + ")です。")
     End Sub
+
+    ''' <summary>
+    ''' 行数・列数の文字列を数値に変換（数値でない場合は 0）
+    ''' </summary>
+    Private Function ToCount(ByVal text As String) As Integer
+        Return If(IsNumeric(text), CInt(text), 0)
+    End Function
 
     ''' <summary>
     ''' javascriptダイアログを表示
